@@ -141,6 +141,7 @@ Public Class Form1
                         If dr("IDperg") = x Then
                             If x = 100 Then
                                 MessageBox.Show("Limite de perguntas atingido")
+                                DBCon.Close()
                                 Exit Sub
                             End If
                             x = x + 1
@@ -229,8 +230,8 @@ Public Class Form1
                 Else
                     TextBox1.Text = ""
                     TextBox6.Text = ""
-                    NumericUpDown1.Value = 1
                     y = 1
+                    NumericUpDown1.Value = 1
                     TextBox2.Text = ""
                     TextBox3.Text = ""
                     TextBox4.Text = ""
