@@ -154,6 +154,7 @@ Public Class Form1
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
                 DBCon.Close()
+                confirm = False
             End Try
         End While
         ' With check set, callers only want x, so the displayed question number is left as the
@@ -302,14 +303,16 @@ Public Class Form1
                 If MessageBox.Show("Deseja mesmo excluir a pergunta? A pergunta " & (x - 1) & " tomará o lugar desta.", "Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
                     Dim deleteperg As String = "DELETE FROM perguntas WHERE IDperg=" & NumericUpDown2.Value
                     Dim cmd1 = New OleDb.OleDbCommand(deleteperg, DBCon)
+                    Dim excluidas As Integer = 0
                     Try
                         DBCon.Open()
-                        cmd1.ExecuteNonQuery()
+                        excluidas = cmd1.ExecuteNonQuery()
                         DBCon.Close()
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
                         DBCon.Close()
                     End Try
+                    If excluidas = 0 Then Exit Sub
                 Else
                     Exit Sub
                 End If
@@ -344,8 +347,9 @@ Public Class Form1
                     Cmd.Parameters.AddWithValue("@alter4", TextBox5.Text)
                     Try
                         DBCon.Open()
-                        Cmd.ExecuteNonQuery()
+                        Dim alteradas As Integer = Cmd.ExecuteNonQuery()
                         DBCon.Close()
+                        If alteradas = 0 Then Exit Sub
                         MessageBox.Show("Dados alterados.", "ATENÇÃO", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         resetlabels()
                     Catch ex As Exception

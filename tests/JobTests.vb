@@ -35,14 +35,16 @@ Public Class JobTests
 
     ''' <summary>
     ''' Runs action, answering each modal form (a MessageBox) that it opens; returns their captions.
+    ''' atSecond, if given, runs when the second one opens: it ends a fault that would else repeat.
     ''' </summary>
-    Private Function Answer(result As DialogResult, action As Action) As String()
+    Private Function Answer(result As DialogResult, action As Action, Optional atSecond As Action = Nothing) As String()
         Dim captions As New List(Of String)
         Using timer As New Timer With {.Interval = 20}
             AddHandler timer.Tick, Sub()
                                        For Each f In Application.OpenForms.Cast(Of Form).ToArray()
                                            If f.Modal AndAlso f.DialogResult = DialogResult.None Then
                                                captions.Add(f.Text)
+                                               If captions.Count = 2 AndAlso atSecond IsNot Nothing Then atSecond()
                                                f.DialogResult = result
                                            End If
                                        Next
@@ -170,6 +172,13 @@ Public Class JobTests
         f.NumericUpDown2.Value = 1
         Answer(DialogResult.Yes, Sub() Press(f.Label8))
         Assert.Equal({New Object() {1L, "Pergunta 3"}, New Object() {2L, "Pergunta 2"}}, Query("SELECT IDperg, pergunta FROM perguntas ORDER BY IDperg"))
+        ' A number with no question, and a delete that fails: nothing moves, and no success is shown.
+        f.NumericUpDown2.Value = 5
+        Assert.Equal({"Atenção"}, Answer(DialogResult.Yes, Sub() Press(f.Label8)))
+        Query("CREATE TRIGGER falha BEFORE DELETE ON perguntas BEGIN SELECT RAISE(ABORT, 'falha'); END")
+        f.NumericUpDown2.Value = 1
+        Assert.Equal({"Atenção", ""}, Answer(DialogResult.Yes, Sub() Press(f.Label8)))
+        Assert.Equal({New Object() {1L, "Pergunta 3"}, New Object() {2L, "Pergunta 2"}}, Query("SELECT IDperg, pergunta FROM perguntas ORDER BY IDperg"))
     End Sub
 
     <Fact>
@@ -184,6 +193,11 @@ Public Class JobTests
         Answer(DialogResult.Yes, Sub() Press(f.Label8))
         Assert.Equal({New Object() {1L, "Pergunta 1", 1.0, 2L, "a", "b", "c", "d"}, New Object() {2L, "Nova", 5.0, 4L, "a", "b", "c", "e"}},
                      Query("SELECT * FROM perguntas ORDER BY IDperg"))
+        ' A number with no question saves nothing: no "Dados alterados.", and the typed text stays.
+        f.NumericUpDown2.Value = 5
+        f.TextBox1.Text = "Outra"
+        Assert.Equal({"Atenção"}, Answer(DialogResult.Yes, Sub() Press(f.Label8)))
+        Assert.Equal("Outra", f.TextBox1.Text)
     End Sub
 
     <Fact>
@@ -196,7 +210,9 @@ Public Class JobTests
         f.NumericUpDown2.Value = 1
         f.TextBox1.Text = "Nova"
         Answer(DialogResult.No, Sub() Press(f.Label8))
-        Answer(DialogResult.No, Sub() f.ComboBox1.Text = "Finalizar prova")
+        ' A database error while counting the questions is shown once, not again and again.
+        Query("ALTER TABLE perguntas RENAME TO guardadas")
+        Assert.Equal({"", "Atenção"}, Answer(DialogResult.No, Sub() f.ComboBox1.Text = "Finalizar prova", Sub() Query("ALTER TABLE guardadas RENAME TO perguntas")))
         Assert.Equal(2, Query("SELECT * FROM perguntas WHERE pergunta LIKE 'Pergunta _'").Count)
         Assert.Equal({New Object() {"História", 0L}}, Query("SELECT * FROM dadosprova"))
         Assert.True(f.Visible)
