@@ -78,8 +78,8 @@ Public Class Form1
             check = True
             proxperg()
             If MessageBox.Show("Deseja finalizar a prova? atualmente há " & (x - 1) & " questões cadastradas.", "Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                Dim strxplzin As String = "UPDATE dadosprova SET Npergunta=@Npergunta WHERE materia=@materia"
-                Dim CmdUpdate = New OleDb.OleDbCommand(strxplzin, DBCon)
+                Dim updtdadosprova As String = "UPDATE dadosprova SET Npergunta=@Npergunta WHERE materia=@materia"
+                Dim CmdUpdate = New OleDb.OleDbCommand(updtdadosprova, DBCon)
                 CmdUpdate.Parameters.AddWithValue("@Npergunta", (x - 1))
                 ' A Nothing subject is sent as an empty string, which matches no row unless a
                 ' dadosprova row has an empty materia.
@@ -130,8 +130,8 @@ Public Class Form1
         x = 1
         Dim confirm As Boolean = True
         While confirm = True
-            Dim strXplzin As String = "SELECT * FROM perguntas WHERE IDperg=" & x
-            Dim Cmd = New OleDb.OleDbCommand(strXplzin, DBCon)
+            Dim searchforpergunta As String = "SELECT * FROM perguntas WHERE IDperg=" & x
+            Dim Cmd = New OleDb.OleDbCommand(searchforpergunta, DBCon)
             Try
                 DBCon.Open()
                 dr = Cmd.ExecuteReader
