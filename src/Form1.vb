@@ -13,11 +13,11 @@ Public Class Form1
     ''' </summary>
     Dim modo As Integer = 1
     ''' <summary>
-    ''' x holds the next free question number after proxperg; y holds the last correct-answer value
-    ''' loaded.
+    ''' numproxperg holds the next free question number after proxperg; alterOKlido holds the last
+    ''' correct-answer value loaded.
     ''' </summary>
-    Dim x As Integer = 1
-    Dim y As Integer = 1
+    Dim numproxperg As Integer = 1
+    Dim alterOKlido As Integer = 1
     Dim check As Boolean = False
     ''' <summary>
     ''' Read once when this form is created, so a later change to Form2.materia does not reach this
@@ -73,14 +73,14 @@ Public Class Form1
             GroupBox2.Visible = True
 
         ElseIf ComboBox1.Text = "Finalizar prova" Then
-            ' check stops proxperg from changing the displayed question number; only the count x -
-            ' 1 is needed here.
+            ' check stops proxperg from changing the displayed question number; only the count
+            ' numproxperg - 1 is needed here.
             check = True
             proxperg()
-            If MessageBox.Show("Deseja finalizar a prova? atualmente há " & (x - 1) & " questões cadastradas.", "Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+            If MessageBox.Show("Deseja finalizar a prova? atualmente há " & (numproxperg - 1) & " questões cadastradas.", "Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 Dim updtdadosprova As String = "UPDATE dadosprova SET Npergunta=@Npergunta WHERE materia=@materia"
                 Dim CmdUpdate = New OleDb.OleDbCommand(updtdadosprova, DBCon)
-                CmdUpdate.Parameters.AddWithValue("@Npergunta", (x - 1))
+                CmdUpdate.Parameters.AddWithValue("@Npergunta", (numproxperg - 1))
                 ' A Nothing subject is sent as an empty string, which matches no row unless a
                 ' dadosprova row has an empty materia.
                 CmdUpdate.Parameters.AddWithValue("@materia", If(materia, ""))
@@ -116,21 +116,22 @@ Public Class Form1
         TextBox4.Clear()
         TextBox5.Clear()
         TextBox6.Clear()
-        x = 1
-        y = 1
+        numproxperg = 1
+        alterOKlido = 1
         check = False
     End Sub
 
     ''' <summary>
     ''' Finds the first free question number by probing IDperg = 1, 2, 3 … until a lookup returns no
-    ''' row, leaving it in x. The count of questions is therefore x - 1 only while numbers run from
-    ''' 1 with no gaps; five questions 1–5 give x = 6. Probing stops at 100 with a message.
+    ''' row, leaving it in numproxperg. The count of questions is therefore numproxperg - 1 only
+    ''' while numbers run from 1 with no gaps; five questions 1–5 give numproxperg = 6. Probing stops
+    ''' at 100 with a message.
     ''' </summary>
     Sub proxperg()
-        x = 1
+        numproxperg = 1
         Dim confirm As Boolean = True
         While confirm = True
-            Dim searchforpergunta As String = "SELECT * FROM perguntas WHERE IDperg=" & x
+            Dim searchforpergunta As String = "SELECT * FROM perguntas WHERE IDperg=" & numproxperg
             Dim Cmd = New OleDb.OleDbCommand(searchforpergunta, DBCon)
             Try
                 DBCon.Open()
@@ -138,13 +139,13 @@ Public Class Form1
                 If dr.HasRows Then
 
                     While dr.Read()
-                        If dr("IDperg") = x Then
-                            If x = 100 Then
+                        If dr("IDperg") = numproxperg Then
+                            If numproxperg = 100 Then
                                 MessageBox.Show("Limite de perguntas atingido")
                                 DBCon.Close()
                                 Exit Sub
                             End If
-                            x = x + 1
+                            numproxperg = numproxperg + 1
                         End If
                     End While
                 Else
@@ -157,10 +158,10 @@ Public Class Form1
                 confirm = False
             End Try
         End While
-        ' With check set, callers only want x, so the displayed question number is left as the
+        ' With check set, callers only want numproxperg, so the displayed question number is left as the
         ' user chose it.
         If check = False Then
-            NumericUpDown2.Value = x
+            NumericUpDown2.Value = numproxperg
         End If
     End Sub
 #End Region
@@ -184,7 +185,7 @@ Public Class Form1
     ''' </summary>
     Private Sub NumericUpDown1_ValueChanged(sender As System.Object, e As System.EventArgs) Handles NumericUpDown1.ValueChanged
         If disable = True Then
-            NumericUpDown1.Value = y
+            NumericUpDown1.Value = alterOKlido
         End If
     End Sub
 
@@ -198,7 +199,7 @@ Public Class Form1
         ' In register mode the question number is always the next free one computed by proxperg;
         ' any other value is reverted.
         If modo = 1 Then
-            NumericUpDown2.Value = x
+            NumericUpDown2.Value = numproxperg
         Else
             Dim searchforpergunta As String = "SELECT * FROM perguntas WHERE IDperg=" & NumericUpDown2.Value
             Dim Cmd = New OleDb.OleDbCommand(searchforpergunta, DBCon)
@@ -211,14 +212,14 @@ Public Class Form1
                             TextBox1.Text = dr("pergunta")
                             TextBox6.Text = dr("pontos")
                             NumericUpDown1.Value = dr("alterOK")
-                            y = NumericUpDown1.Value
+                            alterOKlido = NumericUpDown1.Value
                             ' While disable is set, the ValueChanged handler snaps NumericUpDown1
-                            ' back to y, so the assignment above is undone. Clearing disable
-                            ' briefly lets the stored correct answer stick, and y records it.
+                            ' back to alterOKlido, so the assignment above is undone. Clearing disable
+                            ' briefly lets the stored correct answer stick, and alterOKlido records it.
                             If disable = True Then
                                 disable = False
                                 NumericUpDown1.Value = dr("alterOK")
-                                y = NumericUpDown1.Value
+                                alterOKlido = NumericUpDown1.Value
                                 disable = True
                             End If
                             TextBox2.Text = dr("alter1")
@@ -231,7 +232,7 @@ Public Class Form1
                 Else
                     TextBox1.Text = ""
                     TextBox6.Text = ""
-                    y = 1
+                    alterOKlido = 1
                     NumericUpDown1.Value = 1
                     TextBox2.Text = ""
                     TextBox3.Text = ""
@@ -297,10 +298,10 @@ Public Class Form1
                 proxperg()
             Case 3 'Excluir
                 ' check keeps proxperg from moving NumericUpDown2 off the question being deleted,
-                ' while still computing x - 1 as the last question number.
+                ' while still computing numproxperg - 1 as the last question number.
                 check = True
                 proxperg()
-                If MessageBox.Show("Deseja mesmo excluir a pergunta? A pergunta " & (x - 1) & " tomará o lugar desta.", "Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
+                If MessageBox.Show("Deseja mesmo excluir a pergunta? A pergunta " & (numproxperg - 1) & " tomará o lugar desta.", "Atenção", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes Then
                     Dim deleteperg As String = "DELETE FROM perguntas WHERE IDperg=" & NumericUpDown2.Value
                     Dim cmd1 = New OleDb.OleDbCommand(deleteperg, DBCon)
                     Dim excluidas As Integer = 0
@@ -319,7 +320,7 @@ Public Class Form1
                 ' Moves the last question into the deleted slot so numbers stay contiguous and
                 ' proxperg keeps counting correctly. With questions 1–5, deleting 2 renumbers 5 to
                 ' 2, and the next free number becomes 5.
-                Dim updtperg As String = "UPDATE perguntas SET IDperg=@IDperg WHERE IDperg=" & x - 1
+                Dim updtperg As String = "UPDATE perguntas SET IDperg=@IDperg WHERE IDperg=" & numproxperg - 1
                 Dim cmd2 = New OleDb.OleDbCommand(updtperg, DBCon)
                 Try
                     DBCon.Open()
